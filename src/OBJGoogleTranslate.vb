@@ -90,6 +90,8 @@ Public Class OBJGoogleTranslate
         ' DrawRectangle covers width + 1 pixels, so w - 1 and h - 1 keep the outline on the filled
         ' 168 x 22 area.
         graf.DrawRectangle(pen, xi, yi, w-1, h-1)
+        bmpbrush.Dispose()
+        pen.Dispose()
 
         Dim wb As Integer = m_bmpComboDown.Width
         ' The arrow sits one pixel inside the right border, at x = xi + 168 - wb - 1.
@@ -97,6 +99,7 @@ Public Class OBJGoogleTranslate
 
         Dim font As Font = New Font("Arial", 9, FontStyle.Regular)
         TextRenderer.DrawText(graf, m_ResMan.GetString("S_SELECTLANGUAGE"), font, New Point(xi + 4, yi + 3), Color.Black)
+        font.Dispose()
 
         font = New Font("Arial", 8.5, FontStyle.Regular)
         Dim strll As String = m_ResMan.GetString("S_POWEREDBY")
@@ -105,8 +108,10 @@ Public Class OBJGoogleTranslate
 
         ' The logo follows the measured caption, so a 100 px caption puts it at xi + 100.
         graf.DrawImage(m_bmpLogoGoogle, xi - 4 + tailleEcrite.Width + 4, yi + 27)
+        font.Dispose()
         font = New Font("Arial", 9, FontStyle.Bold)
         TextRenderer.DrawText(graf, m_ResMan.GetString("S_TRANSLATE"), font, New Point(xi - 4 + tailleEcrite.Width + 2 + m_bmpLogoGoogle.Width, yi + 25), Color.Black)
+        font.Dispose()
     End Sub
 
     Public Overrides Sub DrawThumbnail(ByVal graf As Graphics, ByVal wi As Integer, ByVal hi As Integer)
