@@ -131,12 +131,10 @@ Public Class OBJGoogleTranslate
         ExportCSSObject = True
     End Function
     Public Function GetLanguageCode() As String
-        Dim g_kernel As CLMKernel
         Dim pageObj As CLMPage = Nothing
 
-        g_kernel = m_kernel
         ' The page language comes from the page object's WebResLang and needs m_kernel from Init.
-        Call g_kernel.GetObjectFromName(m_kernel.GetPageObjectName(), pageObj)
+        Call m_kernel.GetObjectFromName(m_kernel.GetPageObjectName(), pageObj)
 
         GetLanguageCode = pageObj.WebResLang
     End Function
