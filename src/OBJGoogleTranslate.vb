@@ -83,14 +83,14 @@ Public Class OBJGoogleTranslate
     Public Overrides Sub Draw(ByVal graf As Graphics, ByVal xi As Integer, ByVal yi As Integer, ByVal wi As Integer, ByVal hi As Integer)
         Dim w As Integer = 168
         Dim h As Integer = 22
-        Dim bmpbrush As SolidBrush = New SolidBrush(Color.White)
+        Dim brush As SolidBrush = New SolidBrush(Color.White)
         Dim pen As Pen = New Pen(Color.Black)
 
-        graf.FillRectangle(bmpbrush, xi, yi, w, h)
+        graf.FillRectangle(brush, xi, yi, w, h)
         ' DrawRectangle covers width + 1 pixels, so w - 1 and h - 1 keep the outline on the filled
         ' 168 x 22 area.
         graf.DrawRectangle(pen, xi, yi, w-1, h-1)
-        bmpbrush.Dispose()
+        brush.Dispose()
         pen.Dispose()
 
         Dim wb As Integer = m_bmpComboDown.Width
@@ -102,9 +102,9 @@ Public Class OBJGoogleTranslate
         font.Dispose()
 
         font = New Font("Arial", 8.5, FontStyle.Regular)
-        Dim strll As String = m_ResMan.GetString("S_POWEREDBY")
-        TextRenderer.DrawText(graf, strll, font, New Point(xi - 4, yi + 25), Color.Gray)
-        Dim tailleEcrite As SizeF = graf.MeasureString(strll, font)
+        Dim strPoweredBy As String = m_ResMan.GetString("S_POWEREDBY")
+        TextRenderer.DrawText(graf, strPoweredBy, font, New Point(xi - 4, yi + 25), Color.Gray)
+        Dim tailleEcrite As SizeF = graf.MeasureString(strPoweredBy, font)
 
         ' The logo follows the measured caption, so a 100 px caption puts it at xi + 100.
         graf.DrawImage(m_bmpLogoGoogle, xi - 4 + tailleEcrite.Width + 4, yi + 27)
